@@ -33,20 +33,28 @@ Module Panel
     End Function
 
     'Clicks at lX, lY of oForm and hands the modal form that the click opens (a dialog or a
-    'message box) to oInside, which must close it; returns that form.
+    'message box) to oInside, which must close it; returns that form. What fails inside closes
+    'the form and fails the test.
     Public Function ClickToModal(ByVal oForm As Form, ByVal lX As Integer, ByVal lY As Integer, ByVal oInside As Action(Of Form)) As Form
         Dim oOpened As Form = Nothing
+        Dim oFailure As Exception = Nothing
         Dim oTimer As New Timer With {.Interval = 200}
         AddHandler oTimer.Tick, Sub()
                                     oOpened = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(oOpen) oOpen.Modal)
                                     If oOpened IsNot Nothing Then
                                         oTimer.Stop()
-                                        oInside(oOpened)
+                                        Try
+                                            oInside(oOpened)
+                                        Catch ex As Exception
+                                            oFailure = ex
+                                            oOpened.Close()
+                                        End Try
                                     End If
                                 End Sub
         oTimer.Start()
         Mouse(oForm, lX, lY)
         oTimer.Dispose()
+        If oFailure IsNot Nothing Then Throw New Exception("Inside the modal form", oFailure)
         Return oOpened
     End Function
 
