@@ -40,7 +40,7 @@ Module Panel
         Dim oFailure As Exception = Nothing
         Dim oTimer As New Timer With {.Interval = 200}
         AddHandler oTimer.Tick, Sub()
-                                    oOpened = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(oOpen) oOpen.Modal)
+                                    oOpened = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(oOpen) oOpen.Modal AndAlso oOpen IsNot oForm)
                                     If oOpened IsNot Nothing Then
                                         oTimer.Stop()
                                         Try
@@ -56,6 +56,11 @@ Module Panel
         oTimer.Dispose()
         If oFailure IsNot Nothing Then Throw New Exception("Inside the modal form", oFailure)
         Return oOpened
+    End Function
+
+    'The text of a message box (Mono's MessageBoxForm keeps it in msgbox_text).
+    Public Function MessageText(ByVal oMessageBox As Form) As String
+        Return oMessageBox.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oMessageBox)
     End Function
 
     'Exit sits at column 4, row 3 on every screen.
