@@ -5,22 +5,14 @@ Imports Microsoft.Win32
 Public Class ProgramTests
 
     <Theory>
-    <InlineData(E_TYPE.ET_RELEASE, "\AGVBN_EULA.rtf")>
-    <InlineData(E_TYPE.ET_SOURCE, "\AGVBN_SC_EULA.rtf")>
-    Public Sub LicenseOpensTheEulaOfTheTypeInWordPad(ByVal lType As E_TYPE, ByVal sEula As String)
-        SetEdition(E_PL.VBN, lType)
-        Using oMain As fMain = ShowMain()
-            Assert.StartsWith("Wordpad.exe <" & g_sPath & sEula & "> in ", Recorded(Sub() Mouse(oMain, lCol3 + 1, lRow1 + 1)))
-        End Using
-    End Sub
-
-    <Theory>
-    <InlineData(E_TYPE.ET_TRIAL, "\AGCSN_TR.sln")>
-    <InlineData(E_TYPE.ET_SOURCE, "\AGCSN_SC.sln")>
-    Public Sub SolutionOpensTheSolutionOfTheTypeInVisualStudio(ByVal lType As E_TYPE, ByVal sSolution As String)
+    <InlineData(E_TYPE.ET_RELEASE, lCol3, lRow1, "Wordpad.exe <{0}\AGCSN_EULA.rtf>")>
+    <InlineData(E_TYPE.ET_SOURCE, lCol3, lRow1, "Wordpad.exe <{0}\AGCSN_SC_EULA.rtf>")>
+    <InlineData(E_TYPE.ET_TRIAL, lCol2, lRow2, "devenv.exe <{0}\AGCSN_TR.sln>")>
+    <InlineData(E_TYPE.ET_SOURCE, lCol2, lRow2, "devenv.exe <{0}\AGCSN_SC.sln>")>
+    Public Sub LicenseAndSolutionOpenTheFileOfTheType(ByVal lType As E_TYPE, ByVal lX As Integer, ByVal lY As Integer, ByVal sRecorded As String)
         SetEdition(E_PL.CSN, lType)
         Using oMain As fMain = ShowMain()
-            Assert.StartsWith("devenv.exe <" & g_sPath & sSolution & "> in ", Recorded(Sub() Mouse(oMain, lCol2 + 1, lRow2 + 1)))
+            Assert.StartsWith(String.Format(sRecorded, g_sPath) & " in ", Recorded(Sub() Mouse(oMain, lX + 1, lY + 1)))
         End Using
     End Sub
 
