@@ -2,7 +2,7 @@
 Public Class ScreenTests
 
     <Fact>
-    Public Sub MainShowsTheEditionAndFramesTheButtonUnderTheMouse()
+    Public Sub MainShowsTheEditionAndFramesTheButtonUnderTheMouseTillItLeaves()
         SetEdition(E_PL.VC, E_TYPE.ET_TRIAL, "3.1.4")
         Using oMain As fMain = ShowMain()
             Assert.EndsWith("VC", oMain.lblProduct.Text)
@@ -14,6 +14,10 @@ Public Class ScreenTests
             Mouse(oMain, lCol1 + 2, lRow2 + 2, False)
             Assert.Equal({New Rectangle(lCol1, lRow2, lNormalWidth, lNormalHeight)}, oMain.mp_oCRF.mp_oFrames)
             Mouse(oMain, 5, 5, False)
+            Assert.Empty(oMain.mp_oCRF.mp_oFrames)
+
+            Mouse(oMain, lCol4 + 1, lRow3 + 1, False)
+            GetType(Control).GetMethod("OnMouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oMain, {EventArgs.Empty})
             Assert.Empty(oMain.mp_oCRF.mp_oFrames)
         End Using
     End Sub
