@@ -33,8 +33,8 @@ End Enum
 
 Public Module modGeneral
 
-    'Button grid of the 520 x 400 screens: row 1 is used only in columns 3 and 4, below and
-    'left of it sit the labels. A rectangle button spans two columns.
+    'Button grid of the 520 x 400 screens. Row 1 is used only in columns 3 and 4, because the
+    'labels sit at the top left; a rectangle button spans two columns.
     Public Const lCol1 As Integer = 30
     Public Const lCol2 As Integer = 150
     Public Const lCol3 As Integer = 270
