@@ -11,7 +11,7 @@ Public Class fSolution
  
     Private WithEvents cmdExit As clsButton
 
-    Private Sub fHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fSolution_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim oAssembly As System.Reflection.Assembly
         Dim oStream As System.IO.Stream = Nothing
 
@@ -49,10 +49,10 @@ Public Class fSolution
         ' other combination reaches this line with Nothing.
         Me.BackgroundImage = Image.FromStream(oStream)
 
-        cmdMFC = New clsButton(lCol1, lRow2, CInt(lRectangleWidth), CInt(lNormalHeight), Me, mp_oCRF, mp_oButtons)
-        cmdAccess = New clsButton(lCol1, lRow3, CInt(lRectangleWidth), CInt(lNormalHeight), Me, mp_oCRF, mp_oButtons)
+        cmdMFC = New clsButton(lCol1, lRow2, lRectangleWidth, lNormalHeight, Me, mp_oCRF, mp_oButtons)
+        cmdAccess = New clsButton(lCol1, lRow3, lRectangleWidth, lNormalHeight, Me, mp_oCRF, mp_oButtons)
 
-        cmdExit = New clsButton(lCol4, lRow3, CInt(lNormalWidth), CInt(lNormalHeight), Me, mp_oCRF, mp_oButtons)
+        cmdExit = New clsButton(lCol4, lRow3, lNormalWidth, lNormalHeight, Me, mp_oCRF, mp_oButtons)
     End Sub
 #Region "Mouse and Draw"
     '-------------------------------
