@@ -96,7 +96,7 @@ Public Class fHelp
 #Region "Button Events"
     Private Sub cmdOnlineHelp_Click(sender As Object) Handles cmdOnlineHelp.Click
         Dim site As String = "http://www.vendor.example/Documentation/DOCFrameset.aspx?PN=AG&PL=" & g_lPL.ToString()
-        Dim startProcess As Process = Process.Start(site)
+        Process.Start(site)
     End Sub
 
     Private Sub cmdGettingStarted_Click(sender As Object) Handles cmdGettingStarted.Click
@@ -114,10 +114,10 @@ Public Class fHelp
         ' Only VC opens the article without the "#Create" anchor.
         If g_lPL = E_PL.VC Then
             Dim site As String = "http://www.vendor.example/Article.aspx?ID=" & articleID
-            Dim startProcess As Process = Process.Start(site)
+            Process.Start(site)
         Else
             Dim site As String = "http://www.vendor.example/Article.aspx?ID=" & articleID & "#Create"
-            Dim startProcess As Process = Process.Start(site)
+            Process.Start(site)
         End If
 
     End Sub
@@ -140,7 +140,7 @@ Public Class fHelp
         End Select
 
         Dim site As String = "http://www.vendor.example/Article.aspx?ID=" & articleID
-        Dim startProcess As Process = Process.Start(site)
+        Process.Start(site)
     End Sub
 
     Private Sub cmdRequestHelp_Click(sender As Object) Handles cmdRequestHelp.Click

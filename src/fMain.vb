@@ -201,7 +201,7 @@ Public Class fMain
         Dim mp_Fm_Utilities As AGCP.fUtilities
         mp_Fm_Utilities = New AGCP.fUtilities()
         ' The dialog is modal and owned by this form, so the launcher waits until it closes.
-        Dim result As DialogResult = mp_Fm_Utilities.ShowDialog(Me)
+        mp_Fm_Utilities.ShowDialog(Me)
         mp_Fm_Utilities.Dispose()
 
     End Sub
@@ -218,7 +218,7 @@ Public Class fMain
 
             Dim mp_Fm_Solution As AGCP.fSolution
             mp_Fm_Solution = New AGCP.fSolution()
-            Dim result As DialogResult = mp_Fm_Solution.ShowDialog(Me)
+            mp_Fm_Solution.ShowDialog(Me)
             mp_Fm_Solution.Dispose()
 
         Else
@@ -258,7 +258,7 @@ Public Class fMain
 
         mp_Fm_Help = New fHelp()
 
-        Dim result As DialogResult = mp_Fm_Help.ShowDialog(Me)
+        mp_Fm_Help.ShowDialog(Me)
         mp_Fm_Help.Dispose()
 
 
