@@ -43,20 +43,20 @@ Public Class fMain
         'Get and save images as embedded resources
         Dim oAssem As System.Reflection.Assembly
         oAssem = System.Reflection.Assembly.GetExecutingAssembly
-        Dim s As System.IO.Stream
+        Dim oStream As System.IO.Stream
         ' The VC edition uses its own background set. The resource name ends in g_lDir.ToString(),
-        ' so every edition and g_lDir value needs a matching embedded PNG. Otherwise s is Nothing
+        ' so every edition and g_lDir value needs a matching embedded PNG. Otherwise oStream is Nothing
         ' and Image.FromStream fails.
         If g_lPL = E_PL.VC Then
-            s = oAssem.GetManifestResourceStream("AGCP.MainVC" & g_lDir.ToString() & ".png")
+            oStream = oAssem.GetManifestResourceStream("AGCP.MainVC" & g_lDir.ToString() & ".png")
 
         Else
-            s = oAssem.GetManifestResourceStream("AGCP.Main" & g_lDir.ToString() & ".png")
+            oStream = oAssem.GetManifestResourceStream("AGCP.Main" & g_lDir.ToString() & ".png")
         End If
 
-        ' GDI+ needs the source stream to stay open for as long as the image is used, so s must
+        ' GDI+ needs the source stream to stay open for as long as the image is used, so oStream must
         ' not be closed while it is the background.
-        Me.BackgroundImage = Image.FromStream(s)
+        Me.BackgroundImage = Image.FromStream(oStream)
 
         cmdLicense = New clsButton(lCol3, lRow1, lNormalWidth, lNormalHeight, Me, mp_oCRF, mp_oButtons)
         cmdReportBug = New clsButton(lCol4, lRow1, lNormalWidth, lNormalHeight, Me, mp_oCRF, mp_oButtons)
@@ -198,11 +198,11 @@ Public Class fMain
     Private Sub cmdUtilities_Click1(ByVal sender As Object) Handles cmdUtilities.Click
 
         'Utilities
-        Dim mp_Fm_Utilities As AGCP.fUtilities
-        mp_Fm_Utilities = New AGCP.fUtilities()
+        Dim oUtilities As AGCP.fUtilities
+        oUtilities = New AGCP.fUtilities()
         ' The dialog is modal and owned by this form, so the launcher waits until it closes.
-        mp_Fm_Utilities.ShowDialog(Me)
-        mp_Fm_Utilities.Dispose()
+        oUtilities.ShowDialog(Me)
+        oUtilities.Dispose()
 
     End Sub
 
@@ -216,20 +216,20 @@ Public Class fMain
         ' The VC edition picks its solution in fSolution instead of starting the IDE directly.
         If g_lPL = E_PL.VC Then
 
-            Dim mp_Fm_Solution As AGCP.fSolution
-            mp_Fm_Solution = New AGCP.fSolution()
-            mp_Fm_Solution.ShowDialog(Me)
-            mp_Fm_Solution.Dispose()
+            Dim oSolution As AGCP.fSolution
+            oSolution = New AGCP.fSolution()
+            oSolution.ShowDialog(Me)
+            oSolution.Dispose()
 
         Else
 
-            Dim sDEIDEPath As String
+            Dim sDevEnvPath As String
 
-            sDEIDEPath = g_GetDevEnvPath()
+            sDevEnvPath = g_GetDevEnvPath()
 
             ' Calling Length means g_GetDevEnvPath must return an empty string rather than Nothing
             ' when no IDE is found.
-            If sDEIDEPath.Length = 0 Then
+            If sDevEnvPath.Length = 0 Then
                 'No Visual Studio installed, opern project forlder
                 g_RunProgram("explorer.exe", """" & g_sPath & "\""", "", False)
             Else
@@ -238,9 +238,9 @@ Public Class fMain
                 If g_lType = E_TYPE.ET_TRIAL Or g_lType = E_TYPE.ET_RELEASE Then
                     ' Trial and release share the _TR solution. If g_lPL.ToString() gives "VBN",
                     ' this opens "AGVBN_TR.sln" under g_sPath. Any other type opens nothing.
-                    g_RunProgram(sDEIDEPath, """" & g_sPath & "\AG" & g_lPL.ToString() & "_TR.sln""", "", False)
+                    g_RunProgram(sDevEnvPath, """" & g_sPath & "\AG" & g_lPL.ToString() & "_TR.sln""", "", False)
                 ElseIf g_lType = E_TYPE.ET_SOURCE Then
-                    g_RunProgram(sDEIDEPath, """" & g_sPath & "\AG" & g_lPL.ToString() & "_SC.sln""", "", False)
+                    g_RunProgram(sDevEnvPath, """" & g_sPath & "\AG" & g_lPL.ToString() & "_SC.sln""", "", False)
                 End If
 
             End If
@@ -254,12 +254,12 @@ Public Class fMain
     '************************************************************************
     Private Sub cmdHelp_Click(ByVal sender As Object) Handles cmdHelp.Click
 
-        Dim mp_Fm_Help As fHelp
+        Dim oHelp As fHelp
 
-        mp_Fm_Help = New fHelp()
+        oHelp = New fHelp()
 
-        mp_Fm_Help.ShowDialog(Me)
-        mp_Fm_Help.Dispose()
+        oHelp.ShowDialog(Me)
+        oHelp.Dispose()
 
 
     End Sub

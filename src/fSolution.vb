@@ -88,33 +88,33 @@ Public Class fSolution
     End Sub
 #End Region
     Private Sub cmdMFC_Click(ByVal sender As System.Object) Handles cmdMFC.Click
-        Dim sReturn As String
+        Dim sDevEnvPath As String
 
-        sReturn = g_GetDevEnvPath()
+        sDevEnvPath = g_GetDevEnvPath()
 
         ' An empty path means Visual Studio was not found, so the folder opens in Explorer.
-        If sReturn.Length = 0 Then
+        If sDevEnvPath.Length = 0 Then
             Call g_RunProgram("explorer.exe", """" & g_sPath & "\""", "", False)
         Else
             ' Trial and release share the _TR solution and source uses _SC; any other type opens
             ' nothing. With g_lPL = VC this gives "<g_sPath>\AGVC_TR.sln".
             If g_lType = E_TYPE.ET_TRIAL Or g_lType = E_TYPE.ET_RELEASE Then
-                Call g_RunProgram(sReturn, """" & g_sPath & "\AG" & g_lPL.ToString & "_TR.sln""", "", False)
+                Call g_RunProgram(sDevEnvPath, """" & g_sPath & "\AG" & g_lPL.ToString & "_TR.sln""", "", False)
             ElseIf g_lType = E_TYPE.ET_SOURCE Then
-                Call g_RunProgram(sReturn, """" & g_sPath & "\AG" & g_lPL.ToString & "_SC.sln""", "", False)
+                Call g_RunProgram(sDevEnvPath, """" & g_sPath & "\AG" & g_lPL.ToString & "_SC.sln""", "", False)
             End If
         End If
     End Sub
 
     Private Sub cmdAccess_Click(ByVal sender As System.Object) Handles cmdAccess.Click
-        Dim sReturn As String
+        Dim sAccessPath As String
 
-        sReturn = g_GetAccessPath()
+        sAccessPath = g_GetAccessPath()
 
-        If sReturn.Length = 0 Then
+        If sAccessPath.Length = 0 Then
             Call g_RunProgram("explorer.exe", """" & g_sPath & "\AG" & g_lPL.ToString & "CONACC2003\""", "", False)
         Else
-            Call g_RunProgram(sReturn, """" & g_sPath & "\AG" & g_lPL.ToString & "CONACC2003\AG" & g_lPL.ToString & "CONACC2003.mdb""", "", False)
+            Call g_RunProgram(sAccessPath, """" & g_sPath & "\AG" & g_lPL.ToString & "CONACC2003\AG" & g_lPL.ToString & "CONACC2003.mdb""", "", False)
         End If
     End Sub
 

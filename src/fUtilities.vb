@@ -36,15 +36,15 @@ Public Class fUtilities
         lblProduct.Text = "ActiveGantt" + g_lPL.ToString
 
         Dim oAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim mystr As System.IO.Stream
+        Dim oStream As System.IO.Stream
         ' Resource names carry the AGCP prefix. GetManifestResourceStream returns Nothing for an
         ' unknown name, so a renamed image makes FromStream fail.
         If g_lPL = E_PL.VC Then
-            mystr = oAssembly.GetManifestResourceStream("AGCP.UtilitiesVC.png")
+            oStream = oAssembly.GetManifestResourceStream("AGCP.UtilitiesVC.png")
         Else
-            mystr = oAssembly.GetManifestResourceStream("AGCP.Utilities.png")
+            oStream = oAssembly.GetManifestResourceStream("AGCP.Utilities.png")
         End If
-        BackgroundImage = System.Drawing.Image.FromStream(mystr)
+        BackgroundImage = System.Drawing.Image.FromStream(oStream)
 
         ' This button exists only for VC. Otherwise it stays Nothing and its Click handler never
         ' runs.
@@ -95,14 +95,14 @@ Public Class fUtilities
     End Sub
 
     Private Sub cmdSystemInfo_Click(ByVal sender As Object) Handles cmdSystemInfo.Click
-        Dim sCALLARELPath As String
+        Dim sTempPath As String
         Dim oDir As System.IO.DirectoryInfo
         Dim oGuid As Guid
         Dim sFile As String
         Dim sText As String
 
-        sCALLARELPath = Environment.GetEnvironmentVariable("TEMP")
-        oDir = New System.IO.DirectoryInfo(sCALLARELPath + "\CALLAREL\")
+        sTempPath = Environment.GetEnvironmentVariable("TEMP")
+        oDir = New System.IO.DirectoryInfo(sTempPath + "\CALLAREL\")
 
         ' Format "N" gives 32 hex digits with no hyphens, so each click writes a new file in the
         ' CALLAREL temp folder.
@@ -111,7 +111,7 @@ Public Class fUtilities
             oDir.Create()
         End If
 
-        sFile = sCALLARELPath + "\CALLAREL\" + oGuid.ToString("N") + ".txt"
+        sFile = sTempPath + "\CALLAREL\" + oGuid.ToString("N") + ".txt"
 
         sText = vbCrLf + vbCrLf
         sText += "Send message to: support@vendor.example" + vbCrLf + vbCrLf
@@ -132,18 +132,18 @@ Public Class fUtilities
     End Sub
 
     Private Sub cmdUninstall_Click(ByVal sender As Object) Handles cmdUninstall.Click
-        Dim sCALLARELPath As String
+        Dim sTempPath As String
         Dim oDir As System.IO.DirectoryInfo
         Dim sFile As String
 
-        sCALLARELPath = Environment.GetEnvironmentVariable("TEMP")
-        oDir = New System.IO.DirectoryInfo(sCALLARELPath + "\CALLAREL\")
+        sTempPath = Environment.GetEnvironmentVariable("TEMP")
+        oDir = New System.IO.DirectoryInfo(sTempPath + "\CALLAREL\")
 
         If Not oDir.Exists Then
             oDir.Create()
         End If
 
-        sFile = sCALLARELPath + "\CALLAREL\uninstall.cmd"
+        sFile = sTempPath + "\CALLAREL\uninstall.cmd"
         ' ASCII writes no byte order mark, which would break the first command cmd.exe reads.
         g_WriteFile(sFile, "%windir%\system32\control.exe /name Microsoft.ProgramsAndFeatures" + vbCrLf, System.Text.Encoding.ASCII)
 
