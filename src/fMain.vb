@@ -14,7 +14,7 @@ Public Class fMain
     Private WithEvents cmdExit As clsButton
     
     '************************************************************************
-    '* Procedure : Form_Load()
+    '* Procedure : fMain_Load()
     '* DateTime  : 18/12/2008 21:41
     '* Purpose   : Load processing.
     '************************************************************************
@@ -162,11 +162,11 @@ Public Class fMain
     End Sub
 
     '************************************************************************
-    '* Procedure : cmdReportBug_Click1()
+    '* Procedure : cmdReportBug_Click()
     '* DateTime  : 22/12/2008 13:31
     '* Purpose   : Confirm to send an email to contact authors
     '************************************************************************
-    Private Sub cmdReportBug_Click1(ByVal sender As Object) Handles cmdReportBug.Click
+    Private Sub cmdReportBug_Click(ByVal sender As Object) Handles cmdReportBug.Click
 
         ' Frames are switched off while the mail popup is open and switched back on after it
         ' closes.
@@ -191,11 +191,11 @@ Public Class fMain
     End Sub
 
     '************************************************************************
-    '* Procedure : cmdUtilities_Click1()
+    '* Procedure : cmdUtilities_Click()
     '* DateTime  : 18/12/2008 22:07
     '* Purpose   : Handle Utilities click
     '************************************************************************
-    Private Sub cmdUtilities_Click1(ByVal sender As Object) Handles cmdUtilities.Click
+    Private Sub cmdUtilities_Click(ByVal sender As Object) Handles cmdUtilities.Click
 
         'Utilities
         Dim oUtilities As AGCP.fUtilities
@@ -288,7 +288,7 @@ Public Class fMain
     '* DateTime  : 18/12/2008 22:13
     '* Purpose   : Handle Exit click
     '************************************************************************
-    Private Sub cmdExit_Click1(ByVal sender As Object) Handles cmdExit.Click
+    Private Sub cmdExit_Click(ByVal sender As Object) Handles cmdExit.Click
 
         Me.Close()
 
